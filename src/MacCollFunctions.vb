@@ -30,6 +30,7 @@ Module MacCollFunctions
         ReDim Preserve strKeyValues(UBound(strKeyValues) + 1)
         strKeyValues(UBound(strKeyValues)) = strComboText
         Array.Reverse(strKeyValues)
+        cbItem.DataSource = strKeyValues
 
     End Sub
     Public Sub UpdateCollection(strCollectionName As String)
@@ -187,6 +188,7 @@ Module MacCollFunctions
         Dim objPropertiesColl As Object
         Dim objSMSProviderLocation As Object
         Dim objPropertiesSource As Object
+        g_strSCCMServer = strSCCMServer
         Try
             objSWbemLocator = CreateObject("WbemScripting.SWbemLocator")
             g_objSWbemServices = objSWbemLocator.ConnectServer(strSCCMServer, "root\sms")
