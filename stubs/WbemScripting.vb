@@ -66,7 +66,7 @@ Namespace WbemScripting
         End Function
 
         Friend Sub Save()
-            File.WriteAllLines(m_strDataFile, m_strComments.Concat(Instances.Select(Function(o) o.ClassName & String.Concat(o.Properties.Select(Function(p) vbTab & p.Key & "=" & CStr(p.Value))))))
+            File.WriteAllLines(m_strDataFile, m_strComments.Concat(Instances.Select(Function(o) o.ClassName & String.Concat(o.Properties.Select(Function(p) vbTab & p.Key & "=" & Convert.ToString(p.Value))))))
         End Sub
 
         Public Function InstancesOf(ByVal strClass As String) As List(Of SWbemObject)
