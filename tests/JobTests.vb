@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' One test for each job in the program's job list, through its forms as a user drives them.
 ''' </summary>

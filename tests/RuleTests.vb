@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' The rules and error paths that the jobs rest on.
 ''' </summary>

@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-Imports System.Threading
-
 ''' <summary>
 ''' Each test runs on a thread of its own, so that it gets new default form instances (My.Forms), and
 ''' on its own copy of the stand-in's sample site, never the tracked file.
