@@ -109,9 +109,10 @@ Public Class JobTests
         OnUiThread(Sub()
                        Dim objMain As formAddMacColl = Connected()
                        Apply(objMain, "Servers", "PC001" & vbCrLf & "NOPE" & vbCrLf)
-                       Assert.False(Global.SCCMAddMacColl.My.MyProject.Forms.formResults.Visible)
-                       Assert.Empty(Global.SCCMAddMacColl.My.MyProject.Forms.formResults.lbAdded.Items)
-                       Assert.Empty(Global.SCCMAddMacColl.My.MyProject.Forms.formResults.lbNotAdded.Items)
+                       Dim objResults As formResults = Global.SCCMAddMacColl.My.MyProject.Forms.formResults
+                       Assert.False(objResults.Visible)
+                       Assert.Empty(objResults.lbAdded.Items)
+                       Assert.Empty(objResults.lbNotAdded.Items)
 
                        Dim strLists()() As String = Apply(objMain, "Servers", "PC002" & vbCrLf)
                        Assert.Equal({"PC002"}, strLists(0))
