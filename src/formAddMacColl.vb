@@ -114,6 +114,8 @@ Public Class formAddMacColl
     Private Sub btnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnApply.Click
 
         ' The collection name is looked up only when no ID is held yet.
+        ' A looked-up ID serves this Apply alone: a failed Apply puts back the picked ID, or none.
+        Dim strPickedCollID As String = g_strCollID
         If g_strCollID = "" Then
 
             g_strCollID = GetCollectionIDFromName(tbCollection.Text)
@@ -126,11 +128,13 @@ Public Class formAddMacColl
 
         If tbMacFile.Text = "" Then
             MsgBox("Invalid Machine Data File Name. Please try again.")
+            g_strCollID = strPickedCollID
             Exit Sub
         End If
 
         If Not (File.Exists(tbMacFile.Text)) Then
             MsgBox("Invalid Machine Data File Name. Please try again.")
+            g_strCollID = strPickedCollID
             Exit Sub
         Else
             ' The data file path is stored only after the file is confirmed to exist.

@@ -44,6 +44,9 @@ Public Class RuleTests
                        objMain.tbMacFile.Text = MacFile & ".missing"
                        Assert.Equal("Invalid Machine Data File Name. Please try again.", NextMessage(AddressOf objMain.btnApply.PerformClick))
                        Assert.Empty(RulesStored())
+                       ' The ID looked up for the failed Apply is not kept for the next name typed.
+                       Apply(objMain, "Workstations", "PC003")
+                       Assert.Equal({"SMS_CollectionRuleDirect" & vbTab & "CollectionID=LAB00001" & vbTab & "ResourceClassName=SMS_R_System" & vbTab & "ResourceID=16777219" & vbTab & "RuleName=PC003"}, RulesStored())
                    End Sub)
     End Sub
 
