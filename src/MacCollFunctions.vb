@@ -52,9 +52,10 @@ Module MacCollFunctions
             If g_strCollectionInfo(pos, 0) = strCollectionName Then
 
                 objCollections = g_objSWbemServices.Get("SMS_Collection.CollectionID='" & g_strCollectionInfo(pos, 1) & "'")
-                objStartDate = g_objSWbemServices.Get("SMS_ST_NonRecurring")
+                objStartDate = g_objSWbemServices.Get("SMS_ST_NonRecurring").SpawnInstance_
 
-                dtmStartDate = DateString()
+                ' Day/month/year with slashes, the form FormatMyDateTime reads.
+                dtmStartDate = Format(Today, "d\/M\/yyyy")
                 dtmStartDate = FormatMyDateTime(dtmStartDate, True)
 
                 dtmTimeOfDay = TimeOfDay
@@ -65,7 +66,7 @@ Module MacCollFunctions
                 ' layout WMI expects for StartTime.
                 objStartDate.StartTime = dtmStartDate & dtmTimeOfDay & "00.000000+***"
 
-                objCollections.RefreshSchedule = (objStartDate)
+                objCollections.RefreshSchedule = New Object() {objStartDate}
                 objCollections.RefreshType = 2
                 objCollections.Put_
                 objCollections.RequestRefresh()
@@ -156,6 +157,9 @@ Module MacCollFunctions
                                 ' The integer result is stored back as text.
                                 strFormattedDate = CInt(strFormattedDate) + 12
                             End If
+                        ElseIf Right(strDate, 2) = "AM" And strFormattedDate = "12" Then
+                            ' "12:xx AM" is the first hour of the day.
+                            strFormattedDate = "00"
                         End If
 
                         bIsColon = True
