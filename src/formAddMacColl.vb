@@ -17,19 +17,21 @@ Public Class formAddMacColl
             ' CreateSubKey opens a key that already exists, so this chain only creates the levels
             ' that are missing. Each parent is opened writable so its child can be created.
             MyRegKey = Registry.CurrentUser.OpenSubKey("SOFTWARE", True)
-            MyRegKey.CreateSubKey("Melreren")
+            MyRegKey.CreateSubKey("Melreren").Close()
+            MyRegKey.Close()
 
             ' Create HKCU\SOFTWARE\Melreren\SCCMAddMacColl
 
             MyRegKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Melreren", True)
-            MyRegKey.CreateSubKey("SCCMAddMacColl")
+            MyRegKey.CreateSubKey("SCCMAddMacColl").Close()
+            MyRegKey.Close()
 
             ' Create HKCU\SOFTWARE\Melreren\SCCMAddMacColl\SCCMServerNames
             ' Create HKCU\SOFTWARE\Melreren\SCCMAddMacColl\SCCMSiteNames
 
             MyRegKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Melreren\SCCMAddMacColl", True)
-            MyRegKey.CreateSubKey("SCCMServerNames")
-            MyRegKey.CreateSubKey("SCCMSiteNames")
+            MyRegKey.CreateSubKey("SCCMServerNames").Close()
+            MyRegKey.CreateSubKey("SCCMSiteNames").Close()
             MyRegKey.Close()
 
             ' Both keys stay open for the form's lifetime, since the combo lists are filled from
@@ -76,6 +78,8 @@ Public Class formAddMacColl
             btnUnconnect.Visible = True
             btnConnect.Visible = False
             ' Both keys are reopened writable before both combo lists are refreshed.
+            g_ServerRegKey.Close()
+            g_SiteRegKey.Close()
             g_ServerRegKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Melreren\SCCMAddMacColl\SCCMServerNames", True)
             g_SiteRegKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Melreren\SCCMAddMacColl\SCCMSiteNames", True)
             PopulateComboSource(cbServerName, g_ServerRegKey)
