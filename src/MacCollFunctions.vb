@@ -17,7 +17,6 @@ Module MacCollFunctions
     Public Sub PopulateComboSource(ByRef cbItem As ComboBox, ByVal SourceKey As Microsoft.Win32.RegistryKey)
         Dim strComboText As String
         Dim strKeyValues() As String
-        Dim pos As Integer
 
         strComboText = cbItem.Text
         strKeyValues = SourceKey.GetValueNames
@@ -39,7 +38,7 @@ Module MacCollFunctions
 
         On Error Resume Next
 
-        Dim objCollection As Object, objCollections As Object
+        Dim objCollections As Object
         Dim dtmStartDate As String, dtmTimeOfDay As String
         Dim objStartDate As Object
         Dim pos As Integer
@@ -190,7 +189,6 @@ Module MacCollFunctions
         Dim objSWbemLocator As Object
         Dim objSWbemServicesSource As Object
         Dim objPropertiesColl As Object
-        Dim objSMSProviderLocation As Object
         Dim objPropertiesSource As Object
         g_strSCCMServer = strSCCMServer
         Try
@@ -230,7 +228,6 @@ Module MacCollFunctions
         'Creates a new collection
         'Returns the collection ID of the new collection
 
-        Dim strQuery As String
         Dim objNewCollection As Object
         Dim objCollection As Object
         Dim objNewSubColl As Object
