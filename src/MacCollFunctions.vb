@@ -23,7 +23,6 @@ Module MacCollFunctions
         ' The typed text is stored as a value name with empty data, which is how PopulateComboList
         ' reads the entries back.
         SourceKey.SetValue(strComboText, "")
-        SourceKey.SetValue(strComboText, "")
 
         Array.Reverse(strKeyValues)
         ReDim Preserve strKeyValues(UBound(strKeyValues) + 1)
@@ -57,7 +56,6 @@ Module MacCollFunctions
                 dtmStartDate = Format(Today, "d\/M\/yyyy")
                 dtmStartDate = FormatMyDateTime(dtmStartDate, True)
 
-                dtmTimeOfDay = TimeOfDay
                 ' The one-off schedule starts five minutes after the current time.
                 dtmTimeOfDay = FormatMyDateTime(DateAdd("n", 5, TimeOfDay), False)
 
@@ -187,7 +185,6 @@ Module MacCollFunctions
     ''' </summary>
     Public Function ConnectSMSServer(strSCCMServer As String, strSiteCode As String) As Boolean
         Dim objSWbemLocator As Object
-        Dim objSWbemServicesSource As Object
         Dim objPropertiesColl As Object
         Dim objPropertiesSource As Object
         g_strSCCMServer = strSCCMServer
@@ -199,9 +196,7 @@ Module MacCollFunctions
 
             For Each objPropertiesSource In objPropertiesColl
                 If objPropertiesSource.ProviderForLocalSite = True Then
-                    objSWbemServicesSource = objSWbemLocator.ConnectServer(objPropertiesSource.Machine, "root\sms\site_" & strSiteCode)
-
-                    g_objSWbemServices = objSWbemServicesSource
+                    g_objSWbemServices = objSWbemLocator.ConnectServer(objPropertiesSource.Machine, "root\sms\site_" & strSiteCode)
                 End If
             Next
 
@@ -232,8 +227,6 @@ Module MacCollFunctions
         Dim objCollection As Object
         Dim objNewSubColl As Object
 
-        Dim strReturnCollID As String
-
         objNewCollection = g_objSWbemServices.Get("SMS_Collection").SpawnInstance_
         objNewCollection.Comment = strComment
         objNewCollection.Name = strName
@@ -248,9 +241,7 @@ Module MacCollFunctions
         objNewSubColl.subCollectionID = CStr(objCollection.Keys("CollectionID"))
         objNewSubColl.Put_
 
-        strReturnCollID = objNewSubColl.subCollectionID
-
-        CreateCollection = strReturnCollID
+        CreateCollection = objNewSubColl.subCollectionID
 
     End Function
     Public Function GetCollParentFromID(strID As String) As Boolean
@@ -365,7 +356,6 @@ Module MacCollFunctions
         FormProgBar.pbGetCollectionData.Value = 1
         FormProgBar.pbGetCollectionData.Step = 1
 
-        g_numCollections = FormProgBar.pbGetCollectionData.Maximum
         FormProgBar.lblGetCollectionData.Text = "Getting Collections Name 1 of " & g_numCollections
         FormProgBar.Refresh()
 
