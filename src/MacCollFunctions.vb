@@ -37,7 +37,7 @@ Module MacCollFunctions
 
         On Error Resume Next
 
-        Dim objCollections As Object
+        Dim objCollection As Object
         Dim dtmStartDate As String, dtmTimeOfDay As String
         Dim objStartDate As Object
         Dim pos As Integer
@@ -49,7 +49,7 @@ Module MacCollFunctions
         For pos = 0 To UBound(g_strCollectionInfo)
             If g_strCollectionInfo(pos, 0) = strCollectionName Then
 
-                objCollections = g_objSWbemServices.Get("SMS_Collection.CollectionID='" & g_strCollectionInfo(pos, 1) & "'")
+                objCollection = g_objSWbemServices.Get("SMS_Collection.CollectionID='" & g_strCollectionInfo(pos, 1) & "'")
                 objStartDate = g_objSWbemServices.Get("SMS_ST_NonRecurring").SpawnInstance_
 
                 ' Day/month/year with slashes, the form FormatMyDateTime reads.
@@ -63,10 +63,10 @@ Module MacCollFunctions
                 ' layout WMI expects for StartTime.
                 objStartDate.StartTime = dtmStartDate & dtmTimeOfDay & "00.000000+***"
 
-                objCollections.RefreshSchedule = New Object() {objStartDate}
-                objCollections.RefreshType = 2
-                objCollections.Put_
-                objCollections.RequestRefresh()
+                objCollection.RefreshSchedule = New Object() {objStartDate}
+                objCollection.RefreshType = 2
+                objCollection.Put_
+                objCollection.RequestRefresh()
 
                 For i_Start = 1 To Len(g_strColDataFile)
                     If Mid(g_strColDataFile, i_Start, 1) = "_" Then
@@ -381,10 +381,10 @@ Module MacCollFunctions
 
     End Function
     Public Sub AddMachinesToCollection()
-        Dim objSMSCollections As Object
-        Dim objCollectionRule As Object
         Dim objSMSCollection As Object
+        Dim objCollectionRule As Object
         Dim objSMSResources As Object
+        Dim objSMSResource As Object
         Dim strResourceID As String
         Dim strline As String
         Dim i As Integer
@@ -397,7 +397,7 @@ Module MacCollFunctions
         g_strMacsNotAdded(0) = "Initialised"
 
 
-        objSMSCollections = g_objSWbemServices.Get("SMS_Collection.CollectionID=""" & g_strCollID & """")
+        objSMSCollection = g_objSWbemServices.Get("SMS_Collection.CollectionID=""" & g_strCollID & """")
 
         ' The first pass only counts lines, blank ones included, to size the progress bar. The
         ' file is closed and reopened to read from the start.
@@ -424,14 +424,14 @@ Module MacCollFunctions
             strline = LineInput(1)
 
             If strline <> "" Then
-                objSMSCollection = g_objSWbemServices.ExecQuery("SELECT ResourceId FROM SMS_R_System WHERE NetbiosName ='" & EscapeWqlString(strline) & "'")
+                objSMSResources = g_objSWbemServices.ExecQuery("SELECT ResourceId FROM SMS_R_System WHERE NetbiosName ='" & EscapeWqlString(strline) & "'")
 
                 ' Names with no SMS_R_System record go to the not-added list.
-                If objSMSCollection.Count() >= 1 Then
+                If objSMSResources.Count() >= 1 Then
                     strResourceID = 0
                     'loop through resource ids
-                    For Each objSMSResources In objSMSCollection
-                        strResourceID = objSMSResources.ResourceID
+                    For Each objSMSResource In objSMSResources
+                        strResourceID = objSMSResource.ResourceID
                         'if resource ID is not 0 then add to collection
 
                         If strResourceID <> 0 Then
@@ -443,11 +443,11 @@ Module MacCollFunctions
                             ' file.
                             objCollectionRule.RuleName = strline
 
-                            objSMSCollections.AddMembershipRule(objCollectionRule)
+                            objSMSCollection.AddMembershipRule(objCollectionRule)
 
                             ' This refresh excludes subcollections. A single refresh that includes
                             ' them follows once the whole file is processed.
-                            objSMSCollections.RequestRefresh(False)
+                            objSMSCollection.RequestRefresh(False)
                         End If
                         ' A name matching several records is listed once per record, even for a
                         ' record whose ResourceID is 0.
@@ -479,7 +479,7 @@ Module MacCollFunctions
 
         FileClose(1)
 
-        objSMSCollections.RequestRefresh(True)
+        objSMSCollection.RequestRefresh(True)
 
         formAddMacsProgress.Close()
         ' ShowDialog blocks until the results form is closed.
