@@ -90,7 +90,7 @@ Module MacCollFunctions
     ''' gives "20240307". The time branch gives HHMM in 24-hour form and drops the seconds, so
     ''' "9:05:30 PM" gives "2105".
     ''' </summary>
-    Private Function FormatMyDateTime(ByVal strDate As String, ByVal bIsDate As Object) As String
+    Private Function FormatMyDateTime(ByVal strDate As String, ByVal bIsDate As Boolean) As String
         'Formats output Short Data and Time
 
         On Error Resume Next
