@@ -110,8 +110,7 @@ Public Class formAddMacColl
 
     Private Sub ofdMacDataFile_FileOk(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ofdMacDataFile.FileOk
 
-        ' sender is ofdMacDataFile, and filename is resolved late-bound on it.
-        tbMacFile.Text = sender.filename
+        tbMacFile.Text = ofdMacDataFile.FileName
 
     End Sub
 
